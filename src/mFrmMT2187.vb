@@ -2200,7 +2200,7 @@ Public Class mFrmMT2187
             '
             .CntHP.mcntHP_Init()
             .CntHP.mcntHP_NAME(0) = gHeaderTitle 'gstrControlMaster
-            .CntHP.mcntHP_NAME(1) = gstrName 'gstrControlMaster
+            .CntHP.mcntHP_NAME(1) = gstrIni名称 'gstrControlMaster
             .CntHP.mcntHP_NAME(2) = gstrVER
             .CntHP.mcntHP_NAME(3) = "店舗番号:"
             .CntHP.mcntHP_NAME(4) = Format(gintIni店舗, "####0")

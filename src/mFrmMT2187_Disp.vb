@@ -109,7 +109,7 @@ Public Class mFrmMT2187_Disp
         'CNTRH0 Commarea Set
         CntHP.mcntHP_Init()
         CntHP.mcntHP_NAME(0) = gHeaderTitle
-        CntHP.mcntHP_NAME(1) = gstrName
+        CntHP.mcntHP_NAME(1) = gstrIni名称
         CntHP.mcntHP_NAME(2) = gstrVER
         CntHP.mcntHP_NAME(3) = "店舗番号:"
         CntHP.mcntHP_NAME(4) = Format(gintIni店舗, "####0")
