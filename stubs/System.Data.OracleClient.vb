@@ -15,17 +15,19 @@ Namespace System.Data.OracleClient
         Public Property ConnectionString As String
         Public ReadOnly Property State As ConnectionState
             Get
-                Throw New NotImplementedException()
+                If mcnn Is Nothing Then Return ConnectionState.Closed
+                Return mcnn.State
             End Get
         End Property
         Public Sub Open()
-            Throw New NotImplementedException()
+            If mcnn Is Nothing Then mcnn = New NpgsqlConnection(ConnectionString)
+            mcnn.Open()
         End Sub
         Public Sub Close()
-            Throw New NotImplementedException()
+            If mcnn IsNot Nothing Then mcnn.Close()
         End Sub
         Public Function BeginTransaction() As OracleTransaction
-            Throw New NotImplementedException()
+            Return New OracleTransaction With {.mtrn = mcnn.BeginTransaction()}
         End Function
         Public Sub Dispose() Implements IDisposable.Dispose
             Close()
@@ -35,10 +37,10 @@ Namespace System.Data.OracleClient
     Public Class OracleTransaction
         Friend mtrn As NpgsqlTransaction
         Public Sub Commit()
-            Throw New NotImplementedException()
+            mtrn.Commit()
         End Sub
         Public Sub Rollback()
-            Throw New NotImplementedException()
+            mtrn.Rollback()
         End Sub
     End Class
 
@@ -57,45 +59,61 @@ Namespace System.Data.OracleClient
             Connection = cnn
         End Sub
         Public Function ExecuteReader() As OracleDataReader
-            Throw New NotImplementedException()
+            Return New OracleDataReader With {.mdrd = fncCommand().ExecuteReader()}
         End Function
         Public Function ExecuteScalar() As Object
-            Throw New NotImplementedException()
+            Using cmd = fncCommand()
+                Return cmd.ExecuteScalar()
+            End Using
         End Function
         Public Function ExecuteNonQuery() As Integer
-            Throw New NotImplementedException()
+            Using cmd = fncCommand()
+                Return cmd.ExecuteNonQuery()
+            End Using
         End Function
         Public Sub Dispose() Implements IDisposable.Dispose
         End Sub
+
+        ' Npgsql のコマンドを作る (パラメータ名の : / @ は Npgsql が取り除く)
+        Private Function fncCommand() As NpgsqlCommand
+            Dim cmd As New NpgsqlCommand(CommandText, Connection.mcnn)
+            If Transaction IsNot Nothing Then cmd.Transaction = Transaction.mtrn
+            For Each kv In Parameters
+                cmd.Parameters.AddWithValue(kv.Key, If(kv.Value, DBNull.Value))
+            Next
+            Return cmd
+        End Function
     End Class
 
     Public Class OracleDataReader
         Implements IDisposable
         Friend mdrd As NpgsqlDataReader
         Public Function Read() As Boolean
-            Throw New NotImplementedException()
+            Return mdrd.Read()
         End Function
         Default Public ReadOnly Property Item(ByVal strName As String) As Object
             Get
-                Throw New NotImplementedException()
+                Return mdrd(strName)
             End Get
         End Property
         Default Public ReadOnly Property Item(ByVal intI As Integer) As Object
             Get
-                Throw New NotImplementedException()
+                Return mdrd(intI)
             End Get
         End Property
         Public ReadOnly Property HasRows As Boolean
             Get
-                Throw New NotImplementedException()
+                Return mdrd.HasRows
             End Get
         End Property
         ' DataTable へ読み込む
         Public Function ToDataTable() As DataTable
-            Throw New NotImplementedException()
+            Dim dtb As New DataTable
+            dtb.Load(mdrd)
+            Return dtb
         End Function
         Public Sub Close()
-            Throw New NotImplementedException()
+            If mdrd IsNot Nothing Then mdrd.Close()
         End Sub
         Public Sub Dispose() Implements IDisposable.Dispose
             Close()

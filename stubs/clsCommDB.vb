@@ -1,6 +1,10 @@
 ' Stand-in for clsCommDB (the chain's common library): terminal settings, DB connection, server date,
 ' messages, print sequence, log and the save dialog.
 Imports System.Data.OracleClient
+Imports System.Globalization
+Imports System.IO
+Imports System.Text
+Imports System.Xml.Serialization
 
 Namespace clsCommDB
 
@@ -58,31 +62,101 @@ Namespace clsCommDB
         Public mintCSV_Write_Status As Integer
 
         Public Function pfc共通開始(ByVal objForm As Object) As Boolean
-            Throw New NotImplementedException()
+            Try
+                Using sr As New StreamReader(fncINI_File())
+                    Xml初期設定 = CType(New XmlSerializer(GetType(XmlIniData)).Deserialize(sr), XmlIniData)
+                End Using
+                Return True
+            Catch ex As Exception
+                Return False
+            End Try
         End Function
         Public Sub psb共通終了()
-            Throw New NotImplementedException()
+            Using sw As New StreamWriter(fncINI_File(), False, New UTF8Encoding(False))
+                Call New XmlSerializer(GetType(XmlIniData)).Serialize(sw, Xml初期設定)
+            End Using
         End Sub
         Public Function pfcDBOpen() As Boolean
-            Throw New NotImplementedException()
+            Try
+                mcnnMate = New OracleConnection(Xml初期設定.Xmlオラクル)
+                mcnnMate.Open()
+                Return True
+            Catch ex As Exception
+                Return False
+            End Try
         End Function
+        ' サーバーの日時
         Public Function pfcGetSysdate() As Boolean
-            Throw New NotImplementedException()
+            Dim dtmNow As DateTime
+            Using cmd As New OracleCommand("SELECT now()", mcnnMate)
+                dtmNow = CDate(cmd.ExecuteScalar()).ToLocalTime()
+            End Using
+            mintSYSDATE = CInt(dtmNow.ToString("yyyyMMdd"))
+            mintSYSDATE_Time = CInt(dtmNow.ToString("HHmmss"))
+            Return True
         End Function
         Public Function FncGET_MSG(ByVal intMsgNo As Integer, ByVal intMsgNo2 As Integer) As Boolean
-            Throw New NotImplementedException()
+            Dim objMsg As Object
+            Using cmd As New OracleCommand("SELECT MSG FROM MSG WHERE MSG_NO = :MSG_NO", mcnnMate)
+                cmd.Parameters(":MSG_NO") = intMsgNo
+                objMsg = cmd.ExecuteScalar()
+            End Using
+            If objMsg Is Nothing OrElse IsDBNull(objMsg) Then Return False
+            mstrMsg_1 = CStr(objMsg)
+            Return True
         End Function
+        ' 印刷連番
         Public Function pfcGetRrinrSEQ_999() As Boolean
-            Throw New NotImplementedException()
+            Using cmd As New OracleCommand("SELECT nextval('PRINT_SEQ')", mcnnMate)
+                mintPrintSEQ_999 = CInt(cmd.ExecuteScalar())
+            End Using
+            Return True
         End Function
         Public Sub psbログ出力(ByVal strLog As String)
-            Throw New NotImplementedException()
+            Dim strDir As String = Path.Combine(mstrPATH, Xml初期設定.XmlLOG_PATH)
+            Directory.CreateDirectory(strDir)
+            File.AppendAllText(Path.Combine(strDir, Xml初期設定.XmlLOG),
+                               Now.ToString("yyyy/MM/dd HH:mm:ss", CultureInfo.InvariantCulture) & "," & strLog & vbCrLf)
         End Sub
+        ' 保存ダイアログ: 0 OK, 1 フォルダなし, 2 ファイル名なし, 9 キャンセル
         Public Function pfcCSV_Write_Main() As Boolean
-            Throw New NotImplementedException()
+            Using dlg As New SaveFileDialog
+                dlg.Title = mstrCSV_Write_Title
+                dlg.InitialDirectory = mstrCSV_Write_Path
+                dlg.FileName = mstrCSV_Write_Name
+                dlg.Filter = mstrCSV_Write_Filter
+                mstrCSV_Write_File_Name = ""
+                If dlg.ShowDialog() <> DialogResult.OK Then
+                    mintCSV_Write_Status = 9
+                ElseIf Path.GetFileName(dlg.FileName) = "" Then
+                    mintCSV_Write_Status = 2
+                ElseIf Not Directory.Exists(Path.GetDirectoryName(dlg.FileName)) Then
+                    mintCSV_Write_Status = 1
+                Else
+                    mstrCSV_Write_File_Name = dlg.FileName
+                    If Not mstrCSV_Write_File_Name.EndsWith(mstrCSV_Write_Filter_Chk, StringComparison.OrdinalIgnoreCase) Then
+                        mstrCSV_Write_File_Name &= mstrCSV_Write_Filter_Chk
+                    End If
+                    mstrCSV_Write_Path = Path.GetDirectoryName(mstrCSV_Write_File_Name)
+                    mintCSV_Write_Status = 0
+                End If
+            End Using
+            Return mintCSV_Write_Status = 0
         End Function
+        ' 1 行書き出し (Shift_JIS, CRLF)
         Public Function pfcCSV_Write_Item(ByVal strPGMID As String, ByVal blnAppend As Boolean, ByVal strLine As String) As Boolean
-            Throw New NotImplementedException()
+            Try
+                Using sw As New StreamWriter(mstrCSV_Write_File_Name, blnAppend, Encoding.GetEncoding("Shift_JIS"))
+                    sw.Write(If(strLine.EndsWith(vbCrLf), strLine, strLine & vbCrLf))
+                End Using
+                Return True
+            Catch ex As Exception
+                Return False
+            End Try
+        End Function
+
+        Private Function fncINI_File() As String
+            Return Path.Combine(mstrPATH, "INI", "初期設定.xml")
         End Function
     End Class
 

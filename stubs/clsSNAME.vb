@@ -16,7 +16,17 @@ Namespace clsSNAME
 
         ' mudtSNAME(0) の会社・MAIN・SUB で読み、名称と VALUE1 を返す
         Public Function fncその他名_get() As Boolean
-            Throw New NotImplementedException()
+            Using cmd As New OracleCommand("SELECT NAME, VALUE1 FROM SNAME WHERE KAISYA = :KAISYA AND MAIN = :MAIN AND SUB = :SUB", mcnnMate)
+                cmd.Parameters(":KAISYA") = mudtSNAME(0).mintKAISYA
+                cmd.Parameters(":MAIN") = mudtSNAME(0).mintMAIN
+                cmd.Parameters(":SUB") = mudtSNAME(0).mlngSUB
+                Using drd = cmd.ExecuteReader()
+                    If Not drd.Read() Then Return False
+                    mudtSNAME(0).mstrNAME = drd("NAME") & ""
+                    mudtSNAME(0).mdecVALUE1 = CDec(drd("VALUE1"))
+                End Using
+            End Using
+            Return True
         End Function
     End Class
 End Namespace

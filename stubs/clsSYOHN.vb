@@ -14,8 +14,18 @@ Namespace clsSYOHN
         Public mintSyohnTenpoLock As Integer
         Public mudtSYOHN(0) As Data
 
+        ' 会社・JAN で商品名を読む (店舗別ロック時は店舗の行、それ以外は店舗 0 の行)
         Public Function fnc商品_get() As Boolean
-            Throw New NotImplementedException()
+            Using cmd As New OracleCommand("SELECT NM FROM SYOHN WHERE KAISYA = :KAISYA AND TENPO = :TENPO AND JAN = :JAN", mcnnMate)
+                cmd.Parameters(":KAISYA") = mudtSYOHN(0).mintKAISYA
+                cmd.Parameters(":TENPO") = If(mintSyohnTenpoLock = 1, mudtSYOHN(0).mintTENPO, 0)
+                cmd.Parameters(":JAN") = mudtSYOHN(0).mlngJAN
+                Using drd = cmd.ExecuteReader()
+                    If Not drd.Read() Then Return False
+                    mudtSYOHN(0).mstrNM = drd("NM") & ""
+                End Using
+            End Using
+            Return True
         End Function
     End Class
 End Namespace
