@@ -126,6 +126,7 @@ Public Class mFrmMT2187_Disp
         '************************************************
         '       *****  初期処理（Function Key制御）  *****
         'CNTRF0 Commarea Set
+        gcntFP = CntFP
         CntFP.mcntFP_Init()
         CntFP.mcntFPintF_FUNC(0) = True
         CntFP.mcntFPintF_FUNC(1) = True
