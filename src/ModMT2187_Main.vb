@@ -122,8 +122,11 @@ Module ModMT2187_Main
     Private Const mintMAIN_免税区分 As Integer = 40
 
     Public Sub Main()
+        Dim frm As New mFrmMT2187
+        ' Mono は使用不可のフォームを閉じないため、隠しフォームを使用可にして起動する
+        frm.Enabled = True
         Application.EnableVisualStyles()
-        Application.Run(New mFrmMT2187)
+        Application.Run(frm)
     End Sub
 
     '部門名称

@@ -43,7 +43,7 @@ Friend Class AppDriver
         mWatch = Stopwatch.StartNew()
         tmr.Start()
         Try
-            Application.Run(New mFrmMT2187)
+            ModMT2187_Main.Main()
         Catch ex As Exception
             mErrors.Add(ex.ToString)
         End Try
