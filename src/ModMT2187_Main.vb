@@ -123,10 +123,11 @@ Module ModMT2187_Main
 
     Public Sub Main()
         Dim frm As New mFrmMT2187
-        ' Mono は使用不可のフォームを閉じないため、隠しフォームを使用可にして起動する
+        ' Mono は使用不可のフォームを閉じず、入れ子のダイアログ中に閉じた Run の主フォームでは
+        ' 終了しないため、隠しフォームを使用可にしてダイアログとして起動する
         frm.Enabled = True
         Application.EnableVisualStyles()
-        Application.Run(frm)
+        frm.ShowDialog()
     End Sub
 
     '部門名称

@@ -2157,6 +2157,8 @@ Public Class mFrmMT2187
     ''' </summary>
     Private Sub FrmMT2187_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Dim intI As Integer
+        ' Mono は Load 中に閉じたフォームにも Shown を送る
+        If gFrmプリント範囲 Is Nothing Then Exit Sub
 
         With gFrmプリント範囲
             ' Handlers are attached before ShowDialog so the range form's first Shown and key

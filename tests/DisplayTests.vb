@@ -40,7 +40,7 @@ Public Class DisplayTests
                     Assert.Equal("1", Disp().lbl店舗コード.Text)
                     Assert.Equal("本店", Disp().lbl店舗名称.Text)
                     subCheckGrid(1, "b.grup", "")
-                    Assert.Equal(CStr(fncSql("SELECT name FROM sname WHERE main = 20 AND sub = :p0", gdtbDisp.Rows(0)("PKEY"))(0)(0)), gdtbDisp.Rows(0)("NAME"))
+                    Assert.Equal(CStr(fncSql("SELECT name FROM sname WHERE main = 20 AND sub = :p0", gdtbDisp.Rows(0)("PKEY")).Rows(0)(0)), gdtbDisp.Rows(0)("NAME"))
                     Disp().Button2.PerformClick()
                     subCheckGrid(1, "u.bumon", "")
                     Disp().Button3.PerformClick()
@@ -80,6 +80,7 @@ Public Class DisplayTests
                 End Sub)
         drv.Add(Function() Disp() IsNot Nothing AndAlso Disp().dgvList.Visible,
                 Sub()
+                    DispKey(11)
                     DispKey(11)
                     subCheckGrid(0, "b.grup", " AND u.s_date = 20261201 AND u.men_state_cd = 156 AND u.menkubn = 2")
                     DispKey(1)
@@ -126,7 +127,7 @@ Public Class DisplayTests
         Dim drv As New AppDriver
         drv.Add(Function() Range() IsNot Nothing,
                 Sub()
-                    Assert.False(Range().txt部門To.Visible)
+                    Assert.False(OnScreen(Range().txt部門To))
                     Range().txt部門From.Text = "301"
                     Key(12)
                 End Sub)
@@ -169,7 +170,12 @@ Public Class DisplayTests
         Dim intRows As Integer
         Dim drv As New AppDriver
         drv.Add(Function() Range() IsNot Nothing, Sub() Key(12))
-        drv.Add(Function() Disp() IsNot Nothing AndAlso Disp().dgvList.Visible, Sub() Disp().Button2.PerformClick() : intRows = gdtbDisp.Rows.Count : DispKey(8))
+        drv.Add(Function() Disp() IsNot Nothing AndAlso Disp().dgvList.Visible,
+                Sub()
+                    Disp().Button2.PerformClick()
+                    intRows = gdtbDisp.Rows.Count
+                    DispKey(8)
+                End Sub)
         drv.Add(Function() AppDriver.Dialog("免税売上表ＣＳＶ書出し") IsNot Nothing, Sub() AppDriver.SaveDialog(AppDriver.Dialog("免税売上表ＣＳＶ書出し"), strFile))
         drv.Add(Function() Disp().CntFP.mcntFPstrMsg = MsgText(27), Sub() DispKey(8))
         drv.Add(Function() AppDriver.Dialog("免税売上表ＣＳＶ書出し") IsNot Nothing,

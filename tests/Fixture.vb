@@ -4,12 +4,11 @@ Imports System.Xml.Linq
 ''' 試験の前準備: 実行フォルダーの INI、端末設定の復元、画面定義と DB の確認用 SQL。
 ''' </summary>
 Friend Module Fixture
-    Private mstrIniOrg As String
     Private mstrDefDefault As String
 
     Public ReadOnly Property BinPath As String
         Get
-            Return Path.GetDirectoryName(GetType(Fixture).Assembly.Location)
+            Return AppDomain.CurrentDomain.BaseDirectory
         End Get
     End Property
     Public ReadOnly Property IniFile As String
@@ -30,8 +29,7 @@ Friend Module Fixture
         If Not Directory.Exists(strLink) Then
             Process.Start("ln", "-sfn """ & Path.Combine(BinPath, "INI") & """ """ & strLink & """").WaitForExit()
         End If
-        If mstrIniOrg Is Nothing Then mstrIniOrg = File.ReadAllText(IniFile)
-        File.WriteAllText(IniFile, mstrIniOrg)
+        File.Copy(Path.Combine(BinPath, "初期設定.org.xml"), IniFile, True)
         If File.Exists(DefFile) Then File.Delete(DefFile)
     End Sub
 
@@ -41,7 +39,7 @@ Friend Module Fixture
         doc.Save(IniFile)
     End Sub
 
-    ' 既定の画面定義 (初回起動で作られるもの) の項目 intField を書き換えて保存する
+    ' 既定の画面定義 (初回起動で作られるもの) の項目 intField (負なら項目全体) を書き換えて保存する
     Public Sub subEditDef(ByVal strName As String, ByVal intField As Integer, ByVal strValue As String)
         If mstrDefDefault Is Nothing Then
             subReset()
@@ -52,7 +50,7 @@ Friend Module Fixture
         End If
         Dim doc = If(File.Exists(DefFile), XDocument.Load(DefFile), XDocument.Parse(mstrDefDefault))
         Dim strData = doc.Root.Element(strName).Value.Split(","c)
-        strData(intField) = strValue
+        If intField < 0 Then strData = {strValue} Else strData(intField) = strValue
         doc.Root.Element(strName).Value = String.Join(",", strData)
         Using sw As New StreamWriter(DefFile, False, Text.Encoding.GetEncoding("Shift_JIS"))
             doc.Save(sw)
@@ -85,6 +83,11 @@ Friend Module Fixture
             Next
             Return cmd.ExecuteReader().ToDataTable()
         End Using
+    End Function
+
+    ' 画面に置かれて表示されている
+    Public Function OnScreen(ByVal ctl As Control) As Boolean
+        Return ctl.Parent IsNot Nothing AndAlso ctl.Visible
     End Function
 
     Public Function MsgText(ByVal intNo As Integer) As String
