@@ -39,8 +39,9 @@ Namespace cntFkeyPanel
             tmrShift.Start()
         End Sub
 
-        Protected Overrides Sub OnResize(ByVal e As EventArgs)
-            MyBase.OnResize(e)
+        ' 親フォームの拡大縮小の後にも並べ直す
+        Protected Overrides Sub OnLayout(ByVal e As LayoutEventArgs)
+            MyBase.OnLayout(e)
             If mbtn Is Nothing Then Exit Sub
             Dim intW As Integer = (ClientSize.Width - 4 - 20 - 22) \ 12
             For intI As Integer = 0 To 11

@@ -19,9 +19,10 @@ Namespace cntHaedPanel
             Size = New Size(1014, 101)
         End Sub
 
-        Protected Overrides Sub OnResize(ByVal e As EventArgs)
-            MyBase.OnResize(e)
-            If mlbl(0) Is Nothing Then Exit Sub
+        ' 親フォームの拡大縮小の後にも並べ直す
+        Protected Overrides Sub OnLayout(ByVal e As LayoutEventArgs)
+            MyBase.OnLayout(e)
+            If mlbl(11) Is Nothing Then Exit Sub
             Dim intW As Integer = ClientSize.Width
             Dim intY As Integer = ClientSize.Height - 26
             mlbl(1).SetBounds(6, 2, intW \ 2, 22)
