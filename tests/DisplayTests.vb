@@ -195,4 +195,33 @@ Public Class DisplayTests
         ' 終了時に前回のフォルダーを端末設定へ保存する
         Assert.Contains(strDir, File.ReadAllText(IniFile))
     End Sub
+
+    <Fact>
+    Public Sub 店舗を選択一覧で選ぶ項目は選んだ店舗だけを出す()
+        subReset()
+        subEditDef("Xml店舗", 2, "0010")
+        Dim drv As New AppDriver
+        ' 何も選ばなければ該当なし
+        drv.Add(Function() Range() IsNot Nothing, Sub() Key(12))
+        drv.Add(Function() drv.Messages.Count = 1,
+                Sub() AppDriver.AllControls(Range()).OfType(Of Button)().First(Function(b) b.Text = "選択").PerformClick())
+        drv.Add(Function() Range().gFrm店舗選択.Visible,
+                Sub()
+                    With Range().gFrm店舗選択
+                        .lst選択.SetItemChecked(.lst選択.Items.Cast(Of String)().ToList().FindIndex(Function(s) s.StartsWith("3 ")), True)
+                        .btnOK.PerformClick()
+                    End With
+                End Sub)
+        drv.Add(Function() Not Range().gFrm店舗選択.Visible, Sub() Key(12))
+        drv.Add(Function() Disp() IsNot Nothing AndAlso Disp().dgvList.Visible,
+                Sub()
+                    Assert.Equal("3", Disp().lbl店舗コード.Text)
+                    DispKey(11)
+                    subCheckGrid(3, "b.grup", "")
+                    DispKey(1)
+                End Sub)
+        drv.Add(Function() Disp() Is Nothing, Sub() Key(1))
+        drv.Run()
+        Assert.Equal({"対象データはありませんでした。"}, drv.Messages)
+    End Sub
 End Class

@@ -30,6 +30,7 @@ Friend Module Fixture
             Process.Start("ln", "-sfn """ & Path.Combine(BinPath, "INI") & """ """ & strLink & """").WaitForExit()
         End If
         File.Copy(Path.Combine(BinPath, "初期設定.org.xml"), IniFile, True)
+        subEditIni("XmlLOG_PATH", Path.Combine(BinPath, "LOG"))
         If File.Exists(DefFile) Then File.Delete(DefFile)
     End Sub
 
