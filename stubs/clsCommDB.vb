@@ -43,7 +43,6 @@ Namespace clsCommDB
     End Class
 
     Public Class mclsCommDB
-        Public Const mstrINI_File As String = "\INI\初期設定.xml"
 
         Public mstrPATH As String = ""
         Public Xml初期設定 As New XmlIniData
