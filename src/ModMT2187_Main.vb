@@ -33,8 +33,8 @@ Module ModMT2187_Main
     '画面定義
     Public gudt項目Data(30) As Frmプリント範囲.udt項目Data
     Public gudtCommandData(5) As Frmプリント範囲.udtCommandData
-    Public gudtチェックボックス項目Data(2) As Frmプリント範囲.udtチェックボックス項目Data
-    Public gudtラジオボックス項目Data(3) As Frmプリント範囲.udtラジオボックス項目Data
+    Public gudtチェックボックス項目Data(2) As Frmプリント範囲.udtボックス項目Data
+    Public gudtラジオボックス項目Data(3) As Frmプリント範囲.udtボックス項目Data
     Public gudt帳票ヘッダー項目Data(4) As udt帳票ヘッダー項目Data
 
     Public Structure udt帳票ヘッダー項目Data

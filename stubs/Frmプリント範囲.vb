@@ -30,48 +30,8 @@ Namespace Frmプリント範囲
         Dim mstrConnand As String
     End Structure
 
-    Public Structure udtチェックボックス項目Data
-        Dim mintFlag As Integer
-        Dim mstrGbxNm As String
-        Dim mintLocationX As Integer
-        Dim mintLocationY As Integer
-        Dim mintSizeWidth As Integer
-        Dim mintSizeHeight As Integer
-        Dim mblnchkNm1Flag As Boolean
-        Dim mintchkNm1_X As Integer
-        Dim mintchkNm1_Y As Integer
-        Dim mstrchkNm1 As String
-        Dim mblnchkNm2Flag As Boolean
-        Dim mintchkNm2_X As Integer
-        Dim mintchkNm2_Y As Integer
-        Dim mstrchkNm2 As String
-        Dim mblnchkNm3Flag As Boolean
-        Dim mintchkNm3_X As Integer
-        Dim mintchkNm3_Y As Integer
-        Dim mstrchkNm3 As String
-        Dim mblnchkNm4Flag As Boolean
-        Dim mintchkNm4_X As Integer
-        Dim mintchkNm4_Y As Integer
-        Dim mstrchkNm4 As String
-        Dim mblnchkNm5Flag As Boolean
-        Dim mintchkNm5_X As Integer
-        Dim mintchkNm5_Y As Integer
-        Dim mstrchkNm5 As String
-        Dim mblnchkNm6Flag As Boolean
-        Dim mintchkNm6_X As Integer
-        Dim mintchkNm6_Y As Integer
-        Dim mstrchkNm6 As String
-        Dim mblnchkNm7Flag As Boolean
-        Dim mintchkNm7_X As Integer
-        Dim mintchkNm7_Y As Integer
-        Dim mstrchkNm7 As String
-        Dim mblnchkNm8Flag As Boolean
-        Dim mintchkNm8_X As Integer
-        Dim mintchkNm8_Y As Integer
-        Dim mstrchkNm8 As String
-    End Structure
-
-    Public Structure udtラジオボックス項目Data
+    ' チェックボックス・ラジオボックスの組の定義
+    Public Structure udtボックス項目Data
         Dim mintFlag As Integer
         Dim mstrGbxNm As String
         Dim mintLocationX As Integer
@@ -128,16 +88,13 @@ Namespace Frmプリント範囲
         Public btnOK As New Button With {.Text = "OK"}
         Public btnCancel As New Button With {.Text = "キャンセル", .DialogResult = DialogResult.Cancel}
         Private mstrSQL As String
-        ' 0 = blnSEL, 1 = blnTSEL, 2 = blnBSEL
-        Private mintSel As Integer
 
         ' 派生側の配列 (Set で件数も設定)
         Protected MustOverride Property pudtSET As udt選択()
 
-        Protected Sub New(ByVal strTitle As String, ByVal strSQL As String, ByVal intSel As Integer)
+        Protected Sub New(ByVal strTitle As String, ByVal strSQL As String)
             Text = strTitle
             mstrSQL = strSQL
-            mintSel = intSel
             FormBorderStyle = FormBorderStyle.FixedDialog
             MaximizeBox = False
             MinimizeBox = False
@@ -181,20 +138,17 @@ Namespace Frmプリント範囲
             If Not Visible Then Exit Sub
             Dim udt() As udt選択 = pudtSET
             For intI As Integer = 0 To Math.Min(udt.Length, lst選択.Items.Count) - 1
-                lst選択.SetItemChecked(intI, Choose(mintSel + 1, udt(intI).blnSEL, udt(intI).blnTSEL, udt(intI).blnBSEL))
+                lst選択.SetItemChecked(intI, udt(intI).blnSEL)
             Next
         End Sub
 
         Private Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs)
             Dim udt() As udt選択 = pudtSET
-            Dim bln As Boolean
+            ' 店舗は blnTSEL、部門は blnBSEL、他は blnSEL で読まれる
             For intI As Integer = 0 To Math.Min(udt.Length, lst選択.Items.Count) - 1
-                bln = lst選択.GetItemChecked(intI)
-                Select Case mintSel
-                    Case 1 : udt(intI).blnTSEL = bln
-                    Case 2 : udt(intI).blnBSEL = bln
-                    Case Else : udt(intI).blnSEL = bln
-                End Select
+                udt(intI).blnSEL = lst選択.GetItemChecked(intI)
+                udt(intI).blnTSEL = udt(intI).blnSEL
+                udt(intI).blnBSEL = udt(intI).blnSEL
             Next
             DialogResult = DialogResult.OK
         End Sub
@@ -205,7 +159,7 @@ Namespace Frmプリント範囲
         Public mintTenpo_Max As Integer
         Public mudtTENPO_SET() As udt選択 = New udt選択() {}
         Public Sub New()
-            MyBase.New("店舗選択", "SELECT SUB, NAME FROM SNAME WHERE KAISYA = :KAISYA AND MAIN = 10 ORDER BY SUB", 1)
+            MyBase.New("店舗選択", "SELECT SUB, NAME FROM SNAME WHERE KAISYA = :KAISYA AND MAIN = 10 ORDER BY SUB")
         End Sub
         Protected Overrides Property pudtSET As udt選択()
             Get
@@ -222,7 +176,7 @@ Namespace Frmプリント範囲
         Public mintBumon_Max As Integer
         Public mudtBUMON_SET() As udt選択 = New udt選択() {}
         Public Sub New()
-            MyBase.New("部門選択", "SELECT CD, NM FROM BUMON WHERE KAISYA = :KAISYA ORDER BY CD", 2)
+            MyBase.New("部門選択", "SELECT CD, NM FROM BUMON WHERE KAISYA = :KAISYA ORDER BY CD")
         End Sub
         Protected Overrides Property pudtSET As udt選択()
             Get
@@ -239,7 +193,7 @@ Namespace Frmプリント範囲
         Public mintSiire_Max As Integer
         Public mudtSiire_SET() As udt選択 = New udt選択() {}
         Public Sub New()
-            MyBase.New("仕入先選択", "SELECT CD, NM FROM SIIRE WHERE KAISYA = :KAISYA ORDER BY CD", 0)
+            MyBase.New("仕入先選択", "SELECT CD, NM FROM SIIRE WHERE KAISYA = :KAISYA ORDER BY CD")
         End Sub
         Protected Overrides Property pudtSET As udt選択()
             Get
@@ -256,7 +210,7 @@ Namespace Frmプリント範囲
         Public mintmaker_Max As Integer
         Public mudtmaker_SET() As udt選択 = New udt選択() {}
         Public Sub New()
-            MyBase.New("メーカー選択", "SELECT CD, NM FROM MAKER WHERE KAISYA = :KAISYA ORDER BY CD", 0)
+            MyBase.New("メーカー選択", "SELECT CD, NM FROM MAKER WHERE KAISYA = :KAISYA ORDER BY CD")
         End Sub
         Protected Overrides Property pudtSET As udt選択()
             Get
@@ -273,7 +227,7 @@ Namespace Frmプリント範囲
         Public mintKisetu_Max As Integer
         Public mudtKISETU_SET() As udt選択 = New udt選択() {}
         Public Sub New()
-            MyBase.New("季節選択", "SELECT CD, NM FROM KISETU WHERE KAISYA = :KAISYA ORDER BY CD", 0)
+            MyBase.New("季節選択", "SELECT CD, NM FROM KISETU WHERE KAISYA = :KAISYA ORDER BY CD")
         End Sub
         Protected Overrides Property pudtSET As udt選択()
             Get
@@ -325,8 +279,8 @@ Namespace Frmプリント範囲
         Public gblnSNAME_Home_get As Boolean
         Public gudt項目Data() As udt項目Data
         Public gudtCommandData() As udtCommandData
-        Public gudtチェックボックス項目Data() As udtチェックボックス項目Data
-        Public gudtラジオボックス項目Data() As udtラジオボックス項目Data
+        Public gudtチェックボックス項目Data() As udtボックス項目Data
+        Public gudtラジオボックス項目Data() As udtボックス項目Data
 
         Public gFrm店舗選択 As New mFrm店舗選択
         Public gFrm部門選択 As New mFrm部門選択
