@@ -26,7 +26,7 @@ Friend Module Fixture
     Public Sub subReset()
         ' テストホストの起動フォルダーから INI が見えるようにする
         Dim strLink = Path.Combine(Application.StartupPath, "INI")
-        If Not Directory.Exists(strLink) Then
+        If Path.GetFullPath(Application.StartupPath).TrimEnd("/"c) <> Path.GetFullPath(BinPath).TrimEnd("/"c) Then
             Process.Start("ln", "-sfn """ & Path.Combine(BinPath, "INI") & """ """ & strLink & """").WaitForExit()
         End If
         File.Copy(Path.Combine(BinPath, "初期設定.org.xml"), IniFile, True)
