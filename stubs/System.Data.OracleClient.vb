@@ -26,29 +26,19 @@ Namespace System.Data.OracleClient
         Public Sub Close()
             If mcnn IsNot Nothing Then mcnn.Close()
         End Sub
-        Public Function BeginTransaction() As OracleTransaction
-            Return New OracleTransaction With {.mtrn = mcnn.BeginTransaction()}
-        End Function
         Public Sub Dispose() Implements IDisposable.Dispose
             Close()
         End Sub
     End Class
 
+    ' 型だけ使われる
     Public Class OracleTransaction
-        Friend mtrn As NpgsqlTransaction
-        Public Sub Commit()
-            mtrn.Commit()
-        End Sub
-        Public Sub Rollback()
-            mtrn.Rollback()
-        End Sub
     End Class
 
     Public Class OracleCommand
         Implements IDisposable
         Public Property CommandText As String
         Public Property Connection As OracleConnection
-        Public Property Transaction As OracleTransaction
         ' 名前付きパラメータ (:名前 または @名前)
         Public ReadOnly Parameters As New Dictionary(Of String, Object)
 
@@ -66,18 +56,12 @@ Namespace System.Data.OracleClient
                 Return cmd.ExecuteScalar()
             End Using
         End Function
-        Public Function ExecuteNonQuery() As Integer
-            Using cmd = fncCommand()
-                Return cmd.ExecuteNonQuery()
-            End Using
-        End Function
         Public Sub Dispose() Implements IDisposable.Dispose
         End Sub
 
         ' Npgsql のコマンドを作る (パラメータ名の : / @ は Npgsql が取り除く)
         Private Function fncCommand() As NpgsqlCommand
             Dim cmd As New NpgsqlCommand(CommandText, Connection.mcnn)
-            If Transaction IsNot Nothing Then cmd.Transaction = Transaction.mtrn
             For Each kv In Parameters
                 cmd.Parameters.AddWithValue(kv.Key, If(kv.Value, DBNull.Value))
             Next
@@ -99,11 +83,6 @@ Namespace System.Data.OracleClient
         Default Public ReadOnly Property Item(ByVal intI As Integer) As Object
             Get
                 Return mdrd(intI)
-            End Get
-        End Property
-        Public ReadOnly Property HasRows As Boolean
-            Get
-                Return mdrd.HasRows
             End Get
         End Property
         ' DataTable へ読み込む
