@@ -411,7 +411,8 @@ Namespace DataDynamics.ActiveReports.Document
         End Sub
         Protected Overrides Sub OnPrintPage(ByVal e As PrintPageEventArgs)
             e.Graphics.PageUnit = GraphicsUnit.Point
-            mobjDocument.Pages(mintPage).psbDraw(e.Graphics, 72)
+            e.Graphics.Transform = New Drawing2D.Matrix(0.1F, 0, 0, 0.1F, 0, 0)    '1/720 inch で描く (文字幅の丸めを抑える)
+            mobjDocument.Pages(mintPage).psbDraw(e.Graphics, 720)
             mintPage += 1
             e.HasMorePages = mintPage <= mintLast
             MyBase.OnPrintPage(e)
@@ -440,7 +441,7 @@ Namespace DataDynamics.ActiveReports.Document
         Public Const FontName As String = "IPAGothic"      'ＭＳ ゴシック等は全て IPAGothic で描く
         Public ReadOnly Items As New List(Of PageItem)
 
-        ' g の PageUnit (Pixel / Point) で 1 inch = sngUnit
+        ' g の単位で 1 inch = sngUnit。Mono は Point 指定の Font を 96 dpi で換算するため、Font は Pixel (= g の単位) で作る
         Friend Sub psbDraw(ByVal g As Graphics, ByVal sngUnit As Single)
             g.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
             For Each itm As PageItem In Items
@@ -454,7 +455,7 @@ Namespace DataDynamics.ActiveReports.Document
                             g.DrawLine(pn, itm.X * sngUnit, itm.Y * sngUnit, itm.X2 * sngUnit, itm.Y2 * sngUnit)
                         End Using
                     Case Else
-                        Using fnt As New Font(FontName, itm.FontSize * sngUnit / 72, If(itm.Bold, FontStyle.Bold, FontStyle.Regular), g.PageUnit),
+                        Using fnt As New Font(FontName, itm.FontSize * sngUnit / 72, If(itm.Bold, FontStyle.Bold, FontStyle.Regular), GraphicsUnit.Pixel),
                               sf As New StringFormat(StringFormatFlags.NoWrap) With {.Alignment = itm.Alignment, .LineAlignment = StringAlignment.Center}
                             g.DrawString(itm.Text, fnt, Brushes.Black, New RectangleF(itm.X * sngUnit, itm.Y * sngUnit, itm.W * sngUnit, itm.H * sngUnit), sf)
                         End Using
