@@ -1986,7 +1986,7 @@ Public Class mFrmMT2187
         '
         With gFrmモニター明細
             forid = -1
-            .gPara基本(29).blnWhereFlag = True
+            .gPara基本(30).blnWhereFlag = True
             ReDim .mudtKISETU_SET(-1)
             .mintKISETU_Free_MAX = 0
             .mblnKisetuFree = True

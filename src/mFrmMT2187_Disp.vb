@@ -314,6 +314,7 @@ Public Class mFrmMT2187_Disp
                     '印字タイプを指定
                     gintPrintType = 1
                     frmPrint.ShowDialog()
+                    frmPrint.Dispose()
                     frmPrint = Nothing
                 End If
             Case C_F即印刷             'F6 "即印刷"
@@ -337,6 +338,7 @@ Public Class mFrmMT2187_Disp
                     CntFP.cntsubFP_Disp(C_F印刷)
                     CntFP.Refresh()
                     frmPrint.ShowDialog()
+                    frmPrint.Dispose()
                     frmPrint = Nothing
                     'クラスの初期化
                     Dim clsComDBB As clsCommDB.mclsCommDB
@@ -373,8 +375,9 @@ Public Class mFrmMT2187_Disp
                         '印字タイプを指定
                         gintPrintType = 3
                         frmPrint.ShowDialog()
-                        frmPrint = Nothing
                     End If
+                    frmPrint.Dispose()
+                    frmPrint = Nothing
                 Else
                     ' With nothing to output, any earlier message is cleared.
                     CntFP.mcntFPstrMsg = ""
@@ -599,7 +602,7 @@ Public Class mFrmMT2187_Disp
             arr.Add(dr("URKEIS").ToString)
             arr.Add(dr("MEN_KIN").ToString)
 
-            strBuf = String.Join(",", arr.ToArray)
+            strBuf = String.Join(",", arr.ConvertAll(AddressOf fncCSV項目).ToArray)
 
             If gobjCommDB.pfcCSV_Write_Item(gstrPGMID, True, strBuf) = True Then
                 fncCSV_Write_Item = True
@@ -616,6 +619,12 @@ Public Class mFrmMT2187_Disp
 
             End If
         Next
+    End Function
+
+    ' カンマ・引用符を含む項目は引用符で囲む
+    Private Function fncCSV項目(ByVal strItem As String) As String
+        If strItem.IndexOfAny(New Char() {","c, """"c}) < 0 Then Return strItem
+        Return """" & strItem.Replace("""", """""") & """"
     End Function
 
     ' ***** ＰＤＦファイル出力 *****

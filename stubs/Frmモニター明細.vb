@@ -129,7 +129,7 @@ Namespace Frmモニター明細
                 Case 6 : If mblnBumonFree Then Return mudtBUMON_SET
                 Case 7 : If mblnSiireFree Then Return mudtSIIRE_SET
                 Case 8 : If mblnMakerFree Then Return mudtMAKER_SET
-                Case 29 : If mblnKisetuFree Then Return mudtKISETU_SET
+                Case 30 : If mblnKisetuFree Then Return mudtKISETU_SET
             End Select
             Return Nothing
         End Function

@@ -196,28 +196,35 @@ Public Class DisplayTests
         Assert.Contains(strDir, File.ReadAllText(IniFile))
     End Sub
 
+    ' 範囲画面で一覧 frm の「選択」を押す
+    Private Shared Sub subPick(ByVal frm As Form)
+        AppDriver.AllControls(Range()).OfType(Of Button)().First(Function(b) b.Tag Is frm).PerformClick()
+    End Sub
+
+    ' 一覧でコード 3 に印を付けて OK
+    Private Shared Sub subTick3(ByVal frm As Frmプリント範囲.mFrm選択)
+        frm.lst選択.SetItemChecked(frm.lst選択.Items.Cast(Of String)().ToList().FindIndex(Function(s) s.StartsWith("3 ")), True)
+        frm.btnOK.PerformClick()
+    End Sub
+
     <Fact>
-    Public Sub 店舗を選択一覧で選ぶ項目は選んだ店舗だけを出す()
+    Public Sub 店舗と季節を選択一覧で選ぶ項目は選んだものだけを出す()
         subReset()
         subEditDef("Xml店舗", 2, "0010")
+        subEditDef("Xml季節", 2, "0010")
         Dim drv As New AppDriver
         ' 何も選ばなければ該当なし
         drv.Add(Function() Range() IsNot Nothing, Sub() Key(12))
-        drv.Add(Function() drv.Messages.Count = 1,
-                Sub() AppDriver.AllControls(Range()).OfType(Of Button)().First(Function(b) b.Text = "選択").PerformClick())
-        drv.Add(Function() Range().gFrm店舗選択.Visible,
-                Sub()
-                    With Range().gFrm店舗選択
-                        .lst選択.SetItemChecked(.lst選択.Items.Cast(Of String)().ToList().FindIndex(Function(s) s.StartsWith("3 ")), True)
-                        .btnOK.PerformClick()
-                    End With
-                End Sub)
-        drv.Add(Function() Not Range().gFrm店舗選択.Visible, Sub() Key(12))
+        drv.Add(Function() drv.Messages.Count = 1, Sub() subPick(Range().gFrm店舗選択))
+        drv.Add(Function() Range().gFrm店舗選択.Visible, Sub() subTick3(Range().gFrm店舗選択))
+        drv.Add(Function() Not Range().gFrm店舗選択.Visible, Sub() subPick(Range().gFrm季節選択))
+        drv.Add(Function() Range().gFrm季節選択.Visible, Sub() subTick3(Range().gFrm季節選択))
+        drv.Add(Function() Not Range().gFrm季節選択.Visible, Sub() Key(12))
         drv.Add(Function() Disp() IsNot Nothing AndAlso Disp().dgvList.Visible,
                 Sub()
                     Assert.Equal("3", Disp().lbl店舗コード.Text)
                     DispKey(11)
-                    subCheckGrid(3, "b.grup", "")
+                    subCheckGrid(3, "b.grup", " AND u.kisetu = 3")
                     DispKey(1)
                 End Sub)
         drv.Add(Function() Disp() Is Nothing, Sub() Key(1))
