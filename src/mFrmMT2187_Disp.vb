@@ -129,40 +129,40 @@ Public Class mFrmMT2187_Disp
         gcntFP = CntFP
         CntFP.mcntFP_Init()
         CntFP.mcntFPintF_FUNC(0) = True
-        CntFP.mcntFPintF_FUNC(1) = True
-        CntFP.mcntFPstrL_NAME(1) = "F" & 1
-        CntFP.mcntFPstrB_NAME(1) = "終了"
-        CntFP.mcntFPcolBColor(1) = Color.LightCoral
-        CntFP.mcntFPcolFColor(1) = Color.Black
+        CntFP.mcntFPintF_FUNC(C_F終了) = True
+        CntFP.mcntFPstrL_NAME(C_F終了) = "F" & C_F終了
+        CntFP.mcntFPstrB_NAME(C_F終了) = "終了"
+        CntFP.mcntFPcolBColor(C_F終了) = Color.LightCoral
+        CntFP.mcntFPcolFColor(C_F終了) = Color.Black
 
-        CntFP.mcntFPintF_FUNC(3) = False
-        CntFP.mcntFPstrL_NAME(3) = "F" & 3
-        CntFP.mcntFPstrB_NAME(3) = "中止"
-        CntFP.mcntFPcolBColor(3) = Color.LightPink
-        CntFP.mcntFPcolFColor(3) = Color.Red
+        CntFP.mcntFPintF_FUNC(C_F中止) = False
+        CntFP.mcntFPstrL_NAME(C_F中止) = "F" & C_F中止
+        CntFP.mcntFPstrB_NAME(C_F中止) = "中止"
+        CntFP.mcntFPcolBColor(C_F中止) = Color.LightPink
+        CntFP.mcntFPcolFColor(C_F中止) = Color.Red
 
-        CntFP.mcntFPintF_FUNC(5) = True
-        CntFP.mcntFPstrL_NAME(5) = "F" & 5
-        CntFP.mcntFPstrB_NAME(5) = "印刷"
-        CntFP.mcntFPcolBColor(5) = gcolB表示
-        CntFP.mcntFPcolFColor(5) = gcolF表示
-        CntFP.mcntFPintF_FUNC(6) = True
-        CntFP.mcntFPstrL_NAME(6) = "F" & 6
-        CntFP.mcntFPstrB_NAME(6) = "即印刷"
-        CntFP.mcntFPcolBColor(6) = gcolB即印字
-        CntFP.mcntFPcolFColor(6) = gcolF即印字
+        CntFP.mcntFPintF_FUNC(C_F印刷) = True
+        CntFP.mcntFPstrL_NAME(C_F印刷) = "F" & C_F印刷
+        CntFP.mcntFPstrB_NAME(C_F印刷) = "印刷"
+        CntFP.mcntFPcolBColor(C_F印刷) = gcolB表示
+        CntFP.mcntFPcolFColor(C_F印刷) = gcolF表示
+        CntFP.mcntFPintF_FUNC(C_F即印刷) = True
+        CntFP.mcntFPstrL_NAME(C_F即印刷) = "F" & C_F即印刷
+        CntFP.mcntFPstrB_NAME(C_F即印刷) = "即印刷"
+        CntFP.mcntFPcolBColor(C_F即印刷) = gcolB即印字
+        CntFP.mcntFPcolFColor(C_F即印刷) = gcolF即印字
 
-        CntFP.mcntFPintF_FUNC(7) = True
-        CntFP.mcntFPstrL_NAME(7) = "F" & 7
-        CntFP.mcntFPstrB_NAME(7) = "ＰＤＦ"
-        CntFP.mcntFPcolBColor(7) = gcolBＰＤＦ
-        CntFP.mcntFPcolFColor(7) = gcolFＰＤＦ
+        CntFP.mcntFPintF_FUNC(C_FＰＤＦ) = True
+        CntFP.mcntFPstrL_NAME(C_FＰＤＦ) = "F" & C_FＰＤＦ
+        CntFP.mcntFPstrB_NAME(C_FＰＤＦ) = "ＰＤＦ"
+        CntFP.mcntFPcolBColor(C_FＰＤＦ) = gcolBＰＤＦ
+        CntFP.mcntFPcolFColor(C_FＰＤＦ) = gcolFＰＤＦ
 
-        CntFP.mcntFPintF_FUNC(8) = True
-        CntFP.mcntFPstrL_NAME(8) = "F" & 8
-        CntFP.mcntFPstrB_NAME(8) = "ＣＳＶ"
-        CntFP.mcntFPcolBColor(8) = gcolBＣＳＶ
-        CntFP.mcntFPcolFColor(8) = gcolFＣＳＶ
+        CntFP.mcntFPintF_FUNC(C_FＣＳＶ) = True
+        CntFP.mcntFPstrL_NAME(C_FＣＳＶ) = "F" & C_FＣＳＶ
+        CntFP.mcntFPstrB_NAME(C_FＣＳＶ) = "ＣＳＶ"
+        CntFP.mcntFPcolBColor(C_FＣＳＶ) = gcolBＣＳＶ
+        CntFP.mcntFPcolFColor(C_FＣＳＶ) = gcolFＣＳＶ
 
         CntFP.mcntFPintF_FUNC(10) = True
         CntFP.mcntFPstrL_NAME(10) = "F10"
