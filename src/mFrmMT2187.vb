@@ -1075,112 +1075,106 @@ Public Class mFrmMT2187
         ' A checkbox group string must split into at least 39 parts. Indices 1 to 6 describe the
         ' group box, followed by eight blocks of enabled flag, X, Y and label. CBool accepts "0"
         ' as False and other numeric text as True.
-        Dim tTmp1 As Integer
-
-        tTmp1 = intI
-        gudtチェックボックス項目Data(tTmp1).mintFlag = CInt(strData(1))
+        gudtチェックボックス項目Data(intI).mintFlag = CInt(strData(1))
         '名称
-        gudtチェックボックス項目Data(tTmp1).mstrGbxNm = CStr(strData(2))
-        gudtチェックボックス項目Data(tTmp1).mintLocationX = CInt(strData(3))
-        gudtチェックボックス項目Data(tTmp1).mintLocationY = CInt(strData(4))
-        gudtチェックボックス項目Data(tTmp1).mintSizeWidth = CInt(strData(5))
-        gudtチェックボックス項目Data(tTmp1).mintSizeHeight = CInt(strData(6))
+        gudtチェックボックス項目Data(intI).mstrGbxNm = CStr(strData(2))
+        gudtチェックボックス項目Data(intI).mintLocationX = CInt(strData(3))
+        gudtチェックボックス項目Data(intI).mintLocationY = CInt(strData(4))
+        gudtチェックボックス項目Data(intI).mintSizeWidth = CInt(strData(5))
+        gudtチェックボックス項目Data(intI).mintSizeHeight = CInt(strData(6))
         '
-        gudtチェックボックス項目Data(tTmp1).mblnchkNm1Flag = CBool(strData(7))
-        gudtチェックボックス項目Data(tTmp1).mintchkNm1_X = CInt(strData(8))
-        gudtチェックボックス項目Data(tTmp1).mintchkNm1_Y = CInt(strData(9))
-        gudtチェックボックス項目Data(tTmp1).mstrchkNm1 = CStr(strData(10)).Trim()
+        gudtチェックボックス項目Data(intI).mblnchkNm1Flag = CBool(strData(7))
+        gudtチェックボックス項目Data(intI).mintchkNm1_X = CInt(strData(8))
+        gudtチェックボックス項目Data(intI).mintchkNm1_Y = CInt(strData(9))
+        gudtチェックボックス項目Data(intI).mstrchkNm1 = CStr(strData(10)).Trim()
         '
-        gudtチェックボックス項目Data(tTmp1).mblnchkNm2Flag = CBool(strData(11))
-        gudtチェックボックス項目Data(tTmp1).mintchkNm2_X = CInt(strData(12))
-        gudtチェックボックス項目Data(tTmp1).mintchkNm2_Y = CInt(strData(13))
-        gudtチェックボックス項目Data(tTmp1).mstrchkNm2 = CStr(strData(14)).Trim()
+        gudtチェックボックス項目Data(intI).mblnchkNm2Flag = CBool(strData(11))
+        gudtチェックボックス項目Data(intI).mintchkNm2_X = CInt(strData(12))
+        gudtチェックボックス項目Data(intI).mintchkNm2_Y = CInt(strData(13))
+        gudtチェックボックス項目Data(intI).mstrchkNm2 = CStr(strData(14)).Trim()
         '
-        gudtチェックボックス項目Data(tTmp1).mblnchkNm3Flag = CBool(strData(15))
-        gudtチェックボックス項目Data(tTmp1).mintchkNm3_X = CInt(strData(16))
-        gudtチェックボックス項目Data(tTmp1).mintchkNm3_Y = CInt(strData(17))
-        gudtチェックボックス項目Data(tTmp1).mstrchkNm3 = CStr(strData(18)).Trim()
+        gudtチェックボックス項目Data(intI).mblnchkNm3Flag = CBool(strData(15))
+        gudtチェックボックス項目Data(intI).mintchkNm3_X = CInt(strData(16))
+        gudtチェックボックス項目Data(intI).mintchkNm3_Y = CInt(strData(17))
+        gudtチェックボックス項目Data(intI).mstrchkNm3 = CStr(strData(18)).Trim()
         '
-        gudtチェックボックス項目Data(tTmp1).mblnchkNm4Flag = CBool(strData(19))
-        gudtチェックボックス項目Data(tTmp1).mintchkNm4_X = CInt(strData(20))
-        gudtチェックボックス項目Data(tTmp1).mintchkNm4_Y = CInt(strData(21))
-        gudtチェックボックス項目Data(tTmp1).mstrchkNm4 = CStr(strData(22)).Trim()
+        gudtチェックボックス項目Data(intI).mblnchkNm4Flag = CBool(strData(19))
+        gudtチェックボックス項目Data(intI).mintchkNm4_X = CInt(strData(20))
+        gudtチェックボックス項目Data(intI).mintchkNm4_Y = CInt(strData(21))
+        gudtチェックボックス項目Data(intI).mstrchkNm4 = CStr(strData(22)).Trim()
         '
-        gudtチェックボックス項目Data(tTmp1).mblnchkNm5Flag = CBool(strData(23))
-        gudtチェックボックス項目Data(tTmp1).mintchkNm5_X = CInt(strData(24))
-        gudtチェックボックス項目Data(tTmp1).mintchkNm5_Y = CInt(strData(25))
-        gudtチェックボックス項目Data(tTmp1).mstrchkNm5 = CStr(strData(26)).Trim()
+        gudtチェックボックス項目Data(intI).mblnchkNm5Flag = CBool(strData(23))
+        gudtチェックボックス項目Data(intI).mintchkNm5_X = CInt(strData(24))
+        gudtチェックボックス項目Data(intI).mintchkNm5_Y = CInt(strData(25))
+        gudtチェックボックス項目Data(intI).mstrchkNm5 = CStr(strData(26)).Trim()
         '
-        gudtチェックボックス項目Data(tTmp1).mblnchkNm6Flag = CBool(strData(27))
-        gudtチェックボックス項目Data(tTmp1).mintchkNm6_X = CInt(strData(28))
-        gudtチェックボックス項目Data(tTmp1).mintchkNm6_Y = CInt(strData(29))
-        gudtチェックボックス項目Data(tTmp1).mstrchkNm6 = CStr(strData(30)).Trim()
+        gudtチェックボックス項目Data(intI).mblnchkNm6Flag = CBool(strData(27))
+        gudtチェックボックス項目Data(intI).mintchkNm6_X = CInt(strData(28))
+        gudtチェックボックス項目Data(intI).mintchkNm6_Y = CInt(strData(29))
+        gudtチェックボックス項目Data(intI).mstrchkNm6 = CStr(strData(30)).Trim()
         '
-        gudtチェックボックス項目Data(tTmp1).mblnchkNm7Flag = CBool(strData(31))
-        gudtチェックボックス項目Data(tTmp1).mintchkNm7_X = CInt(strData(32))
-        gudtチェックボックス項目Data(tTmp1).mintchkNm7_Y = CInt(strData(33))
-        gudtチェックボックス項目Data(tTmp1).mstrchkNm7 = CStr(strData(34)).Trim()
+        gudtチェックボックス項目Data(intI).mblnchkNm7Flag = CBool(strData(31))
+        gudtチェックボックス項目Data(intI).mintchkNm7_X = CInt(strData(32))
+        gudtチェックボックス項目Data(intI).mintchkNm7_Y = CInt(strData(33))
+        gudtチェックボックス項目Data(intI).mstrchkNm7 = CStr(strData(34)).Trim()
         '
-        gudtチェックボックス項目Data(tTmp1).mblnchkNm8Flag = CBool(strData(35))
-        gudtチェックボックス項目Data(tTmp1).mintchkNm8_X = CInt(strData(36))
-        gudtチェックボックス項目Data(tTmp1).mintchkNm8_Y = CInt(strData(37))
-        gudtチェックボックス項目Data(tTmp1).mstrchkNm8 = CStr(strData(38)).Trim()
+        gudtチェックボックス項目Data(intI).mblnchkNm8Flag = CBool(strData(35))
+        gudtチェックボックス項目Data(intI).mintchkNm8_X = CInt(strData(36))
+        gudtチェックボックス項目Data(intI).mintchkNm8_Y = CInt(strData(37))
+        gudtチェックボックス項目Data(intI).mstrchkNm8 = CStr(strData(38)).Trim()
     End Sub
     '================================================================
     '================RadioBox's======================================
     Private Sub subラジオボックス定義変換処理(ByVal strData As String(), ByVal intI As Integer)
         ' Same layout as the checkbox groups: at least 39 parts. Index 0 is never read, so the
         ' leading full-width space before Dummy in the radio strings has no effect.
-        Dim tTmp1 As Integer
-
-        tTmp1 = intI
-        gudtラジオボックス項目Data(tTmp1).mintFlag = CInt(strData(1))
+        gudtラジオボックス項目Data(intI).mintFlag = CInt(strData(1))
         '名称
-        gudtラジオボックス項目Data(tTmp1).mstrGbxNm = CStr(strData(2))
-        gudtラジオボックス項目Data(tTmp1).mintLocationX = CInt(strData(3))
-        gudtラジオボックス項目Data(tTmp1).mintLocationY = CInt(strData(4))
-        gudtラジオボックス項目Data(tTmp1).mintSizeWidth = CInt(strData(5))
-        gudtラジオボックス項目Data(tTmp1).mintSizeHeight = CInt(strData(6))
+        gudtラジオボックス項目Data(intI).mstrGbxNm = CStr(strData(2))
+        gudtラジオボックス項目Data(intI).mintLocationX = CInt(strData(3))
+        gudtラジオボックス項目Data(intI).mintLocationY = CInt(strData(4))
+        gudtラジオボックス項目Data(intI).mintSizeWidth = CInt(strData(5))
+        gudtラジオボックス項目Data(intI).mintSizeHeight = CInt(strData(6))
         '
-        gudtラジオボックス項目Data(tTmp1).mblnchkNm1Flag = CBool(strData(7))
-        gudtラジオボックス項目Data(tTmp1).mintchkNm1_X = CInt(strData(8))
-        gudtラジオボックス項目Data(tTmp1).mintchkNm1_Y = CInt(strData(9))
-        gudtラジオボックス項目Data(tTmp1).mstrchkNm1 = CStr(strData(10)).Trim()
+        gudtラジオボックス項目Data(intI).mblnchkNm1Flag = CBool(strData(7))
+        gudtラジオボックス項目Data(intI).mintchkNm1_X = CInt(strData(8))
+        gudtラジオボックス項目Data(intI).mintchkNm1_Y = CInt(strData(9))
+        gudtラジオボックス項目Data(intI).mstrchkNm1 = CStr(strData(10)).Trim()
         '
-        gudtラジオボックス項目Data(tTmp1).mblnchkNm2Flag = CBool(strData(11))
-        gudtラジオボックス項目Data(tTmp1).mintchkNm2_X = CInt(strData(12))
-        gudtラジオボックス項目Data(tTmp1).mintchkNm2_Y = CInt(strData(13))
-        gudtラジオボックス項目Data(tTmp1).mstrchkNm2 = CStr(strData(14)).Trim()
+        gudtラジオボックス項目Data(intI).mblnchkNm2Flag = CBool(strData(11))
+        gudtラジオボックス項目Data(intI).mintchkNm2_X = CInt(strData(12))
+        gudtラジオボックス項目Data(intI).mintchkNm2_Y = CInt(strData(13))
+        gudtラジオボックス項目Data(intI).mstrchkNm2 = CStr(strData(14)).Trim()
         '
-        gudtラジオボックス項目Data(tTmp1).mblnchkNm3Flag = CBool(strData(15))
-        gudtラジオボックス項目Data(tTmp1).mintchkNm3_X = CInt(strData(16))
-        gudtラジオボックス項目Data(tTmp1).mintchkNm3_Y = CInt(strData(17))
-        gudtラジオボックス項目Data(tTmp1).mstrchkNm3 = CStr(strData(18)).Trim()
+        gudtラジオボックス項目Data(intI).mblnchkNm3Flag = CBool(strData(15))
+        gudtラジオボックス項目Data(intI).mintchkNm3_X = CInt(strData(16))
+        gudtラジオボックス項目Data(intI).mintchkNm3_Y = CInt(strData(17))
+        gudtラジオボックス項目Data(intI).mstrchkNm3 = CStr(strData(18)).Trim()
         '
-        gudtラジオボックス項目Data(tTmp1).mblnchkNm4Flag = CBool(strData(19))
-        gudtラジオボックス項目Data(tTmp1).mintchkNm4_X = CInt(strData(20))
-        gudtラジオボックス項目Data(tTmp1).mintchkNm4_Y = CInt(strData(21))
-        gudtラジオボックス項目Data(tTmp1).mstrchkNm4 = CStr(strData(22)).Trim()
+        gudtラジオボックス項目Data(intI).mblnchkNm4Flag = CBool(strData(19))
+        gudtラジオボックス項目Data(intI).mintchkNm4_X = CInt(strData(20))
+        gudtラジオボックス項目Data(intI).mintchkNm4_Y = CInt(strData(21))
+        gudtラジオボックス項目Data(intI).mstrchkNm4 = CStr(strData(22)).Trim()
         '
-        gudtラジオボックス項目Data(tTmp1).mblnchkNm5Flag = CBool(strData(23))
-        gudtラジオボックス項目Data(tTmp1).mintchkNm5_X = CInt(strData(24))
-        gudtラジオボックス項目Data(tTmp1).mintchkNm5_Y = CInt(strData(25))
-        gudtラジオボックス項目Data(tTmp1).mstrchkNm5 = CStr(strData(26)).Trim()
+        gudtラジオボックス項目Data(intI).mblnchkNm5Flag = CBool(strData(23))
+        gudtラジオボックス項目Data(intI).mintchkNm5_X = CInt(strData(24))
+        gudtラジオボックス項目Data(intI).mintchkNm5_Y = CInt(strData(25))
+        gudtラジオボックス項目Data(intI).mstrchkNm5 = CStr(strData(26)).Trim()
         '
-        gudtラジオボックス項目Data(tTmp1).mblnchkNm6Flag = CBool(strData(27))
-        gudtラジオボックス項目Data(tTmp1).mintchkNm6_X = CInt(strData(28))
-        gudtラジオボックス項目Data(tTmp1).mintchkNm6_Y = CInt(strData(29))
-        gudtラジオボックス項目Data(tTmp1).mstrchkNm6 = CStr(strData(30)).Trim()
+        gudtラジオボックス項目Data(intI).mblnchkNm6Flag = CBool(strData(27))
+        gudtラジオボックス項目Data(intI).mintchkNm6_X = CInt(strData(28))
+        gudtラジオボックス項目Data(intI).mintchkNm6_Y = CInt(strData(29))
+        gudtラジオボックス項目Data(intI).mstrchkNm6 = CStr(strData(30)).Trim()
         '
-        gudtラジオボックス項目Data(tTmp1).mblnchkNm7Flag = CBool(strData(31))
-        gudtラジオボックス項目Data(tTmp1).mintchkNm7_X = CInt(strData(32))
-        gudtラジオボックス項目Data(tTmp1).mintchkNm7_Y = CInt(strData(33))
-        gudtラジオボックス項目Data(tTmp1).mstrchkNm7 = CStr(strData(34)).Trim()
+        gudtラジオボックス項目Data(intI).mblnchkNm7Flag = CBool(strData(31))
+        gudtラジオボックス項目Data(intI).mintchkNm7_X = CInt(strData(32))
+        gudtラジオボックス項目Data(intI).mintchkNm7_Y = CInt(strData(33))
+        gudtラジオボックス項目Data(intI).mstrchkNm7 = CStr(strData(34)).Trim()
         '
-        gudtラジオボックス項目Data(tTmp1).mblnchkNm8Flag = CBool(strData(35))
-        gudtラジオボックス項目Data(tTmp1).mintchkNm8_X = CInt(strData(36))
-        gudtラジオボックス項目Data(tTmp1).mintchkNm8_Y = CInt(strData(37))
-        gudtラジオボックス項目Data(tTmp1).mstrchkNm8 = CStr(strData(38)).Trim()
+        gudtラジオボックス項目Data(intI).mblnchkNm8Flag = CBool(strData(35))
+        gudtラジオボックス項目Data(intI).mintchkNm8_X = CInt(strData(36))
+        gudtラジオボックス項目Data(intI).mintchkNm8_Y = CInt(strData(37))
+        gudtラジオボックス項目Data(intI).mstrchkNm8 = CStr(strData(38)).Trim()
     End Sub
     '================================================================
     Private Sub sub各項目定義変換処理(ByVal strData As String(), ByVal intI As Integer)
@@ -1188,26 +1182,23 @@ Public Class mFrmMT2187
         ' 18 are name, flag, key, X, Y, index, tab stop, home, order, note flag, note text, To-box
         ' flag, initial From, initial To, maximum bytes, copy flag, memo 1 and memo 2. A shorter
         ' string throws IndexOutOfRangeException.
-        Dim tTmp1 As Integer
-
-        tTmp1 = intI
-        gudt項目Data(tTmp1).mstrName = CStr(strData(1).Trim())
-        gudt項目Data(tTmp1).mintFlag = CInt(strData(2))
-        gudt項目Data(tTmp1).mintKey = CInt(strData(3))
-        gudt項目Data(tTmp1).mintPosX = CInt(strData(4))
-        gudt項目Data(tTmp1).mintPosY = CInt(strData(5))
-        gudt項目Data(tTmp1).mintIndex = CInt(strData(6))
-        gudt項目Data(tTmp1).mintTabStop = CInt(strData(7))
-        gudt項目Data(tTmp1).mintHome = CInt(strData(8))
-        gudt項目Data(tTmp1).mintOrder = CInt(strData(9))
-        gudt項目Data(tTmp1).mintNoteFlag = CInt(strData(10))
-        gudt項目Data(tTmp1).mstrNoteContents = CStr(strData(11))
+        gudt項目Data(intI).mstrName = CStr(strData(1).Trim())
+        gudt項目Data(intI).mintFlag = CInt(strData(2))
+        gudt項目Data(intI).mintKey = CInt(strData(3))
+        gudt項目Data(intI).mintPosX = CInt(strData(4))
+        gudt項目Data(intI).mintPosY = CInt(strData(5))
+        gudt項目Data(intI).mintIndex = CInt(strData(6))
+        gudt項目Data(intI).mintTabStop = CInt(strData(7))
+        gudt項目Data(intI).mintHome = CInt(strData(8))
+        gudt項目Data(intI).mintOrder = CInt(strData(9))
+        gudt項目Data(intI).mintNoteFlag = CInt(strData(10))
+        gudt項目Data(intI).mstrNoteContents = CStr(strData(11))
         ' The To-box flag is honoured only for enabled items, where the flag is 1. Every other
         ' item is treated as a single-value field.
-        If gudt項目Data(tTmp1).mintFlag = 1 Then
-            gudt項目Data(tTmp1).mintToTxtFlag = CInt(strData(12))
+        If gudt項目Data(intI).mintFlag = 1 Then
+            gudt項目Data(intI).mintToTxtFlag = CInt(strData(12))
         Else
-            gudt項目Data(tTmp1).mintToTxtFlag = 0
+            gudt項目Data(intI).mintToTxtFlag = 0
         End If
 
         ' Items 16, 25 and 26 keep their bounds as text because their entries use an empty From
@@ -1215,16 +1206,16 @@ Public Class mFrmMT2187
         ' empty or non-numeric string throws.
         Select Case intI
             Case 16, 25, 26                     '品番、カラー名称、サイズ名称
-                gudt項目Data(tTmp1).mstrInitFrom = CStr(strData(13))
-                gudt項目Data(tTmp1).mstrInitTo = CStr(strData(14)).Trim()
+                gudt項目Data(intI).mstrInitFrom = CStr(strData(13))
+                gudt項目Data(intI).mstrInitTo = CStr(strData(14)).Trim()
             Case Else
-                gudt項目Data(tTmp1).mlngInitFrom = CLng(strData(13))
-                gudt項目Data(tTmp1).mlngInitTo = CLng(strData(14))
+                gudt項目Data(intI).mlngInitFrom = CLng(strData(13))
+                gudt項目Data(intI).mlngInitTo = CLng(strData(14))
         End Select
-        gudt項目Data(tTmp1).mintNnsMaxByte = CInt(strData(15))
-        gudt項目Data(tTmp1).mintCopyFlag = CInt(strData(16))
-        gudt項目Data(tTmp1).mstrMemo1 = CStr(strData(17))
-        gudt項目Data(tTmp1).mstrMemo2 = CStr(strData(18))
+        gudt項目Data(intI).mintNnsMaxByte = CInt(strData(15))
+        gudt項目Data(intI).mintCopyFlag = CInt(strData(16))
+        gudt項目Data(intI).mstrMemo1 = CStr(strData(17))
+        gudt項目Data(intI).mstrMemo2 = CStr(strData(18))
     End Sub
     ''' <summary>
     ''' Only the first five comma-separated command-line values are kept, in gudtCommandData(1) to
@@ -1254,39 +1245,36 @@ Public Class mFrmMT2187
     ''' Unlike checkbox labels, the values are stored untrimmed.
     ''' </summary>
     Private Sub sub帳票ヘッダー項目定義変換処理(ByVal strData As String(), ByVal intI As Integer)
-        Dim tTmp1 As Integer
-
-        tTmp1 = intI
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm1 = strData(1)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm2 = strData(2)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm3 = strData(3)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm4 = strData(4)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm5 = strData(5)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm6 = strData(6)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm7 = strData(7)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm8 = strData(8)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm9 = strData(9)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm10 = strData(10)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm11 = strData(11)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm12 = strData(12)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm13 = strData(13)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm14 = strData(14)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm15 = strData(15)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm16 = strData(16)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm17 = strData(17)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm18 = strData(18)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm19 = strData(19)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm20 = strData(20)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm21 = strData(21)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm22 = strData(22)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm23 = strData(23)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm24 = strData(24)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm25 = strData(25)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm26 = strData(26)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm27 = strData(27)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm28 = strData(28)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm29 = strData(29)
-        gudt帳票ヘッダー項目Data(tTmp1).mstrHeaderNm30 = strData(30)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm1 = strData(1)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm2 = strData(2)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm3 = strData(3)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm4 = strData(4)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm5 = strData(5)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm6 = strData(6)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm7 = strData(7)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm8 = strData(8)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm9 = strData(9)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm10 = strData(10)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm11 = strData(11)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm12 = strData(12)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm13 = strData(13)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm14 = strData(14)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm15 = strData(15)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm16 = strData(16)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm17 = strData(17)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm18 = strData(18)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm19 = strData(19)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm20 = strData(20)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm21 = strData(21)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm22 = strData(22)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm23 = strData(23)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm24 = strData(24)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm25 = strData(25)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm26 = strData(26)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm27 = strData(27)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm28 = strData(28)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm29 = strData(29)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm30 = strData(30)
     End Sub
 
 #Region "メニューバー処理"
