@@ -1077,7 +1077,7 @@ Public Class mFrmMT2187
         ' as False and other numeric text as True.
         gudtチェックボックス項目Data(intI).mintFlag = CInt(strData(1))
         '名称
-        gudtチェックボックス項目Data(intI).mstrGbxNm = CStr(strData(2))
+        gudtチェックボックス項目Data(intI).mstrGbxNm = strData(2)
         gudtチェックボックス項目Data(intI).mintLocationX = CInt(strData(3))
         gudtチェックボックス項目Data(intI).mintLocationY = CInt(strData(4))
         gudtチェックボックス項目Data(intI).mintSizeWidth = CInt(strData(5))
@@ -1086,42 +1086,42 @@ Public Class mFrmMT2187
         gudtチェックボックス項目Data(intI).mblnchkNm1Flag = CBool(strData(7))
         gudtチェックボックス項目Data(intI).mintchkNm1_X = CInt(strData(8))
         gudtチェックボックス項目Data(intI).mintchkNm1_Y = CInt(strData(9))
-        gudtチェックボックス項目Data(intI).mstrchkNm1 = CStr(strData(10)).Trim()
+        gudtチェックボックス項目Data(intI).mstrchkNm1 = strData(10).Trim()
         '
         gudtチェックボックス項目Data(intI).mblnchkNm2Flag = CBool(strData(11))
         gudtチェックボックス項目Data(intI).mintchkNm2_X = CInt(strData(12))
         gudtチェックボックス項目Data(intI).mintchkNm2_Y = CInt(strData(13))
-        gudtチェックボックス項目Data(intI).mstrchkNm2 = CStr(strData(14)).Trim()
+        gudtチェックボックス項目Data(intI).mstrchkNm2 = strData(14).Trim()
         '
         gudtチェックボックス項目Data(intI).mblnchkNm3Flag = CBool(strData(15))
         gudtチェックボックス項目Data(intI).mintchkNm3_X = CInt(strData(16))
         gudtチェックボックス項目Data(intI).mintchkNm3_Y = CInt(strData(17))
-        gudtチェックボックス項目Data(intI).mstrchkNm3 = CStr(strData(18)).Trim()
+        gudtチェックボックス項目Data(intI).mstrchkNm3 = strData(18).Trim()
         '
         gudtチェックボックス項目Data(intI).mblnchkNm4Flag = CBool(strData(19))
         gudtチェックボックス項目Data(intI).mintchkNm4_X = CInt(strData(20))
         gudtチェックボックス項目Data(intI).mintchkNm4_Y = CInt(strData(21))
-        gudtチェックボックス項目Data(intI).mstrchkNm4 = CStr(strData(22)).Trim()
+        gudtチェックボックス項目Data(intI).mstrchkNm4 = strData(22).Trim()
         '
         gudtチェックボックス項目Data(intI).mblnchkNm5Flag = CBool(strData(23))
         gudtチェックボックス項目Data(intI).mintchkNm5_X = CInt(strData(24))
         gudtチェックボックス項目Data(intI).mintchkNm5_Y = CInt(strData(25))
-        gudtチェックボックス項目Data(intI).mstrchkNm5 = CStr(strData(26)).Trim()
+        gudtチェックボックス項目Data(intI).mstrchkNm5 = strData(26).Trim()
         '
         gudtチェックボックス項目Data(intI).mblnchkNm6Flag = CBool(strData(27))
         gudtチェックボックス項目Data(intI).mintchkNm6_X = CInt(strData(28))
         gudtチェックボックス項目Data(intI).mintchkNm6_Y = CInt(strData(29))
-        gudtチェックボックス項目Data(intI).mstrchkNm6 = CStr(strData(30)).Trim()
+        gudtチェックボックス項目Data(intI).mstrchkNm6 = strData(30).Trim()
         '
         gudtチェックボックス項目Data(intI).mblnchkNm7Flag = CBool(strData(31))
         gudtチェックボックス項目Data(intI).mintchkNm7_X = CInt(strData(32))
         gudtチェックボックス項目Data(intI).mintchkNm7_Y = CInt(strData(33))
-        gudtチェックボックス項目Data(intI).mstrchkNm7 = CStr(strData(34)).Trim()
+        gudtチェックボックス項目Data(intI).mstrchkNm7 = strData(34).Trim()
         '
         gudtチェックボックス項目Data(intI).mblnchkNm8Flag = CBool(strData(35))
         gudtチェックボックス項目Data(intI).mintchkNm8_X = CInt(strData(36))
         gudtチェックボックス項目Data(intI).mintchkNm8_Y = CInt(strData(37))
-        gudtチェックボックス項目Data(intI).mstrchkNm8 = CStr(strData(38)).Trim()
+        gudtチェックボックス項目Data(intI).mstrchkNm8 = strData(38).Trim()
     End Sub
     '================================================================
     '================RadioBox's======================================
@@ -1130,7 +1130,7 @@ Public Class mFrmMT2187
         ' leading full-width space before Dummy in the radio strings has no effect.
         gudtラジオボックス項目Data(intI).mintFlag = CInt(strData(1))
         '名称
-        gudtラジオボックス項目Data(intI).mstrGbxNm = CStr(strData(2))
+        gudtラジオボックス項目Data(intI).mstrGbxNm = strData(2)
         gudtラジオボックス項目Data(intI).mintLocationX = CInt(strData(3))
         gudtラジオボックス項目Data(intI).mintLocationY = CInt(strData(4))
         gudtラジオボックス項目Data(intI).mintSizeWidth = CInt(strData(5))
@@ -1139,42 +1139,42 @@ Public Class mFrmMT2187
         gudtラジオボックス項目Data(intI).mblnchkNm1Flag = CBool(strData(7))
         gudtラジオボックス項目Data(intI).mintchkNm1_X = CInt(strData(8))
         gudtラジオボックス項目Data(intI).mintchkNm1_Y = CInt(strData(9))
-        gudtラジオボックス項目Data(intI).mstrchkNm1 = CStr(strData(10)).Trim()
+        gudtラジオボックス項目Data(intI).mstrchkNm1 = strData(10).Trim()
         '
         gudtラジオボックス項目Data(intI).mblnchkNm2Flag = CBool(strData(11))
         gudtラジオボックス項目Data(intI).mintchkNm2_X = CInt(strData(12))
         gudtラジオボックス項目Data(intI).mintchkNm2_Y = CInt(strData(13))
-        gudtラジオボックス項目Data(intI).mstrchkNm2 = CStr(strData(14)).Trim()
+        gudtラジオボックス項目Data(intI).mstrchkNm2 = strData(14).Trim()
         '
         gudtラジオボックス項目Data(intI).mblnchkNm3Flag = CBool(strData(15))
         gudtラジオボックス項目Data(intI).mintchkNm3_X = CInt(strData(16))
         gudtラジオボックス項目Data(intI).mintchkNm3_Y = CInt(strData(17))
-        gudtラジオボックス項目Data(intI).mstrchkNm3 = CStr(strData(18)).Trim()
+        gudtラジオボックス項目Data(intI).mstrchkNm3 = strData(18).Trim()
         '
         gudtラジオボックス項目Data(intI).mblnchkNm4Flag = CBool(strData(19))
         gudtラジオボックス項目Data(intI).mintchkNm4_X = CInt(strData(20))
         gudtラジオボックス項目Data(intI).mintchkNm4_Y = CInt(strData(21))
-        gudtラジオボックス項目Data(intI).mstrchkNm4 = CStr(strData(22)).Trim()
+        gudtラジオボックス項目Data(intI).mstrchkNm4 = strData(22).Trim()
         '
         gudtラジオボックス項目Data(intI).mblnchkNm5Flag = CBool(strData(23))
         gudtラジオボックス項目Data(intI).mintchkNm5_X = CInt(strData(24))
         gudtラジオボックス項目Data(intI).mintchkNm5_Y = CInt(strData(25))
-        gudtラジオボックス項目Data(intI).mstrchkNm5 = CStr(strData(26)).Trim()
+        gudtラジオボックス項目Data(intI).mstrchkNm5 = strData(26).Trim()
         '
         gudtラジオボックス項目Data(intI).mblnchkNm6Flag = CBool(strData(27))
         gudtラジオボックス項目Data(intI).mintchkNm6_X = CInt(strData(28))
         gudtラジオボックス項目Data(intI).mintchkNm6_Y = CInt(strData(29))
-        gudtラジオボックス項目Data(intI).mstrchkNm6 = CStr(strData(30)).Trim()
+        gudtラジオボックス項目Data(intI).mstrchkNm6 = strData(30).Trim()
         '
         gudtラジオボックス項目Data(intI).mblnchkNm7Flag = CBool(strData(31))
         gudtラジオボックス項目Data(intI).mintchkNm7_X = CInt(strData(32))
         gudtラジオボックス項目Data(intI).mintchkNm7_Y = CInt(strData(33))
-        gudtラジオボックス項目Data(intI).mstrchkNm7 = CStr(strData(34)).Trim()
+        gudtラジオボックス項目Data(intI).mstrchkNm7 = strData(34).Trim()
         '
         gudtラジオボックス項目Data(intI).mblnchkNm8Flag = CBool(strData(35))
         gudtラジオボックス項目Data(intI).mintchkNm8_X = CInt(strData(36))
         gudtラジオボックス項目Data(intI).mintchkNm8_Y = CInt(strData(37))
-        gudtラジオボックス項目Data(intI).mstrchkNm8 = CStr(strData(38)).Trim()
+        gudtラジオボックス項目Data(intI).mstrchkNm8 = strData(38).Trim()
     End Sub
     '================================================================
     Private Sub sub各項目定義変換処理(ByVal strData As String(), ByVal intI As Integer)
@@ -1182,7 +1182,7 @@ Public Class mFrmMT2187
         ' 18 are name, flag, key, X, Y, index, tab stop, home, order, note flag, note text, To-box
         ' flag, initial From, initial To, maximum bytes, copy flag, memo 1 and memo 2. A shorter
         ' string throws IndexOutOfRangeException.
-        gudt項目Data(intI).mstrName = CStr(strData(1).Trim())
+        gudt項目Data(intI).mstrName = strData(1).Trim()
         gudt項目Data(intI).mintFlag = CInt(strData(2))
         gudt項目Data(intI).mintKey = CInt(strData(3))
         gudt項目Data(intI).mintPosX = CInt(strData(4))
@@ -1192,7 +1192,7 @@ Public Class mFrmMT2187
         gudt項目Data(intI).mintHome = CInt(strData(8))
         gudt項目Data(intI).mintOrder = CInt(strData(9))
         gudt項目Data(intI).mintNoteFlag = CInt(strData(10))
-        gudt項目Data(intI).mstrNoteContents = CStr(strData(11))
+        gudt項目Data(intI).mstrNoteContents = strData(11)
         ' The To-box flag is honoured only for enabled items, where the flag is 1. Every other
         ' item is treated as a single-value field.
         If gudt項目Data(intI).mintFlag = 1 Then
@@ -1206,16 +1206,16 @@ Public Class mFrmMT2187
         ' empty or non-numeric string throws.
         Select Case intI
             Case 16, 25, 26                     '品番、カラー名称、サイズ名称
-                gudt項目Data(intI).mstrInitFrom = CStr(strData(13))
-                gudt項目Data(intI).mstrInitTo = CStr(strData(14)).Trim()
+                gudt項目Data(intI).mstrInitFrom = strData(13)
+                gudt項目Data(intI).mstrInitTo = strData(14).Trim()
             Case Else
                 gudt項目Data(intI).mlngInitFrom = CLng(strData(13))
                 gudt項目Data(intI).mlngInitTo = CLng(strData(14))
         End Select
         gudt項目Data(intI).mintNnsMaxByte = CInt(strData(15))
         gudt項目Data(intI).mintCopyFlag = CInt(strData(16))
-        gudt項目Data(intI).mstrMemo1 = CStr(strData(17))
-        gudt項目Data(intI).mstrMemo2 = CStr(strData(18))
+        gudt項目Data(intI).mstrMemo1 = strData(17)
+        gudt項目Data(intI).mstrMemo2 = strData(18)
     End Sub
     ''' <summary>
     ''' Only the first five comma-separated command-line values are kept, in gudtCommandData(1) to
