@@ -59,7 +59,7 @@ Public MustInherit Class Compute
 
         ' DENPSU counts distinct combinations of these four columns. Example: three matching
         ' rows, two identical in all four, give 2.
-        Dim gc1() As String = New String() {"S_DATE", "TENPO", "REGNO", "DENP"}
+        Dim denpColumns() As String = New String() {"S_DATE", "TENPO", "REGNO", "DENP"}
         Dim pkeyOld As Long = Long.MinValue
 
         ' The appended text starts with " AND ", so viw must already have a non-empty
@@ -71,7 +71,7 @@ Public MustInherit Class Compute
             Dim menkubn As Integer = CInt(row("MENKUBN"))
             ' The values are inserted unquoted, so the key columns are compared as numbers.
             viw.RowFilter = filter + String.Format(FilterFormat, key, menkubn)
-            Dim dtb As DataTable = viw.ToTable(True, gc1)
+            Dim dtb As DataTable = viw.ToTable(True, denpColumns)
             row("DENPSU") = dtb.Rows.Count
             ' pkeyOld starts at Long.MinValue, so the first row always shows its key and name.
             If key <> pkeyOld Then

@@ -38,7 +38,7 @@ Partial Class mFrmMT2187_Disp
         Me.colDENPSU = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colKOSU = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colURKEIS = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.colMEM_KIN = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.colMEN_KIN = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.lbl店舗名称 = New System.Windows.Forms.Label()
         Me.lbl店舗コード = New System.Windows.Forms.Label()
         Me.lbl店舗 = New System.Windows.Forms.Label()
@@ -74,7 +74,7 @@ Partial Class mFrmMT2187_Disp
         Me.dgvList.AllowUserToDeleteRows = False
         Me.dgvList.AllowUserToResizeRows = False
         Me.dgvList.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.dgvList.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.colPKey, Me.colPKeyDisp, Me.colNAME, Me.colMENKUBN_NM, Me.colDENPSU, Me.colKOSU, Me.colURKEIS, Me.colMEM_KIN})
+        Me.dgvList.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.colPKey, Me.colPKeyDisp, Me.colNAME, Me.colMENKUBN_NM, Me.colDENPSU, Me.colKOSU, Me.colURKEIS, Me.colMEN_KIN})
         Me.dgvList.Location = New System.Drawing.Point(12, 129)
         Me.dgvList.MultiSelect = False
         Me.dgvList.Name = "dgvList"
@@ -170,18 +170,18 @@ Partial Class mFrmMT2187_Disp
         Me.colURKEIS.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
         Me.colURKEIS.Width = 130
         '
-        'colMEM_KIN
+        'colMEN_KIN
         '
-        Me.colMEM_KIN.DataPropertyName = "MEN_KIN"
+        Me.colMEN_KIN.DataPropertyName = "MEN_KIN"
         DataGridViewCellStyle106.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleRight
         DataGridViewCellStyle106.Format = "#,0"
-        Me.colMEM_KIN.DefaultCellStyle = DataGridViewCellStyle106
-        Me.colMEM_KIN.HeaderText = "免税額"
-        Me.colMEM_KIN.Name = "colMEM_KIN"
-        Me.colMEM_KIN.ReadOnly = True
-        Me.colMEM_KIN.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
-        Me.colMEM_KIN.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
-        Me.colMEM_KIN.Width = 130
+        Me.colMEN_KIN.DefaultCellStyle = DataGridViewCellStyle106
+        Me.colMEN_KIN.HeaderText = "免税額"
+        Me.colMEN_KIN.Name = "colMEN_KIN"
+        Me.colMEN_KIN.ReadOnly = True
+        Me.colMEN_KIN.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.colMEN_KIN.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.colMEN_KIN.Width = 130
         '
         'lbl店舗名称
         '
@@ -350,7 +350,7 @@ Partial Class mFrmMT2187_Disp
     Friend WithEvents colDENPSU As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents colKOSU As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents colURKEIS As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents colMEM_KIN As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colMEN_KIN As System.Windows.Forms.DataGridViewTextBoxColumn
     Public WithEvents lblSUM_KOSU As System.Windows.Forms.Label
     Public WithEvents lblSUM_URKEIS As System.Windows.Forms.Label
     Public WithEvents lblSUM_MEN_KIN As System.Windows.Forms.Label

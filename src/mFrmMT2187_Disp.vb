@@ -33,11 +33,11 @@ Public Class mFrmMT2187_Disp
 
     ''' <summary>店舗別データ作成</summary>
     Private Sub SetdtbTenpo()
-        Dim dtb As DataView
-        dtb = dtbMain.DefaultView
+        Dim viw As DataView
+        viw = dtbMain.DefaultView
         ' The distinct flag gives one row per store number found in the search result. The value
         ' passed to DataSource must therefore have a TENPO column.
-        dtbTenpo = dtb.ToTable(True, "TENPO")
+        dtbTenpo = viw.ToTable(True, "TENPO")
 
         Dim dtbTenpo2 As DataTable
 
@@ -190,9 +190,9 @@ Public Class mFrmMT2187_Disp
     End Sub
 
     Private Sub ToDisplay()
-        Dim iKOSUtotal As Decimal
+        Dim dKOSUtotal As Decimal
         Dim dURKEIStotal As Decimal
-        Dim iMEN_KINtotal As Decimal
+        Dim dMEN_KINtotal As Decimal
 
         'ＣＮＴＲＦＰキーコントロール
         Dim dv As New DataView(Me.dtbMain)
@@ -247,14 +247,14 @@ Public Class mFrmMT2187_Disp
 
         ' The totals are taken from the rebuilt gdtbDisp, so they follow the current store and
         ' grouping.
-        iKOSUtotal = gdtbDisp.Compute("Sum(KOSU)", String.Empty)
+        dKOSUtotal = gdtbDisp.Compute("Sum(KOSU)", String.Empty)
         dURKEIStotal = gdtbDisp.Compute("Sum(URKEIS)", String.Empty)
-        iMEN_KINtotal = gdtbDisp.Compute("Sum(MEN_KIN)", String.Empty)
+        dMEN_KINtotal = gdtbDisp.Compute("Sum(MEN_KIN)", String.Empty)
 
         ' The "#,0" format matches the grid columns. For example, 1234567 shows as "1,234,567".
-        Me.lblSUM_KOSU.Text = String.Format("{0:#,0}", iKOSUtotal)
+        Me.lblSUM_KOSU.Text = String.Format("{0:#,0}", dKOSUtotal)
         Me.lblSUM_URKEIS.Text = String.Format("{0:#,0}", dURKEIStotal)
-        Me.lblSUM_MEN_KIN.Text = String.Format("{0:#,0}", iMEN_KINtotal)
+        Me.lblSUM_MEN_KIN.Text = String.Format("{0:#,0}", dMEN_KINtotal)
 
         Me.dgvList.DataSource = gdtbDisp
         Me.dgvList.Visible = True
@@ -368,7 +368,7 @@ Public Class mFrmMT2187_Disp
                     CntFP.cntsubFP_Disp(C_F印刷)
                     'ＰＤＦデータ出力処理
                     Dim intPDFTemp As Integer
-                    intPDFTemp = subPDFFile_Out()
+                    intPDFTemp = fncPDFFile_Out()
                     ' A status other than 0 means no file was chosen, so nothing is printed. The
                     ' message set above is left showing.
                     If intPDFTemp = 0 Then
@@ -542,7 +542,7 @@ Public Class mFrmMT2187_Disp
 
         Dim arr As New Collections.Generic.List(Of String)
         Dim strArr As String
-        Dim LngCnt As Integer
+        Dim intCnt As Integer
 
         arr.Add("店舗")
         arr.Add("名称")
@@ -550,14 +550,14 @@ Public Class mFrmMT2187_Disp
 
         ' Only header entry 1 is used. Its seven names follow the first three fields, giving ten
         ' fields to match each item row.
-        LngCnt = 1
-        arr.Add(gudt帳票ヘッダー項目Data(LngCnt).mstrHeaderNm1)
-        arr.Add(gudt帳票ヘッダー項目Data(LngCnt).mstrHeaderNm2)
-        arr.Add(gudt帳票ヘッダー項目Data(LngCnt).mstrHeaderNm3)
-        arr.Add(gudt帳票ヘッダー項目Data(LngCnt).mstrHeaderNm4)
-        arr.Add(gudt帳票ヘッダー項目Data(LngCnt).mstrHeaderNm5)
-        arr.Add(gudt帳票ヘッダー項目Data(LngCnt).mstrHeaderNm6)
-        arr.Add(gudt帳票ヘッダー項目Data(LngCnt).mstrHeaderNm7)
+        intCnt = 1
+        arr.Add(gudt帳票ヘッダー項目Data(intCnt).mstrHeaderNm1)
+        arr.Add(gudt帳票ヘッダー項目Data(intCnt).mstrHeaderNm2)
+        arr.Add(gudt帳票ヘッダー項目Data(intCnt).mstrHeaderNm3)
+        arr.Add(gudt帳票ヘッダー項目Data(intCnt).mstrHeaderNm4)
+        arr.Add(gudt帳票ヘッダー項目Data(intCnt).mstrHeaderNm5)
+        arr.Add(gudt帳票ヘッダー項目Data(intCnt).mstrHeaderNm6)
+        arr.Add(gudt帳票ヘッダー項目Data(intCnt).mstrHeaderNm7)
 
         strArr = String.Join(",", arr.ToArray)
 
@@ -628,7 +628,7 @@ Public Class mFrmMT2187_Disp
     End Function
 
     ' ***** ＰＤＦファイル出力 *****
-    Private Function subPDFFile_Out() As Integer
+    Private Function fncPDFFile_Out() As Integer
 
         gobjCommDB.mstrCSV_Write_Title = Replace(Replace(gHeaderTitle, "　", ""), " ", "") & "ＰＤＦ書出し"
         ' The PDF dialog always starts in gstrIniPDF_PATH; the last-path setting is not used here.
