@@ -10,7 +10,7 @@ Public Class RptMT2187_Out
 
 #Region "ActiveReports Designer で生成されたコード"
     Private mintI As Integer = 0
-    Private i As Integer = 1
+    Private mintDetailCnt As Integer = 1
     Private mintGyo As Integer
     Private mintDataMax As Integer
     ''' <summary>
@@ -204,8 +204,8 @@ Public Class RptMT2187_Out
         ' These counters are reset on every DataInitialize. mintI is not reset here; it starts at
         ' 0 only when the instance is created.
         mintInitFlag = 0
-        ' i starts at 0, not at its declared 1, so the first detail row is shaded.
-        i = 0
+        ' mintDetailCnt starts at 0, not at its declared 1, so the first detail row is shaded.
+        mintDetailCnt = 0
         mintPage = 0
         mintGyo = 0
         mbln1LinePrint = True
@@ -248,8 +248,6 @@ Public Class RptMT2187_Out
     ''' </summary>
     Private Sub RptMT2101_Out2_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles Me.FetchData
 
-        Dim mlngRow As Integer = 0
-
         ' Exactly mintDitailMax records are delivered. With 3 rows, calls one to three return EOF
         ' False with mintI at 1, 2 and 3, and the fourth call ends the data. With 0 rows, the
         ' first call ends it, so no detail row prints.
@@ -269,19 +267,19 @@ Public Class RptMT2187_Out
 #End Region
 
     ''' <summary>
-    ''' Alternates the background shading of detail rows using the class counter i.
+    ''' Alternates the background shading of detail rows using the class counter mintDetailCnt.
     ''' </summary>
     Private Sub Detail_Format(ByVal sender As Object, ByVal e As EventArgs) Handles Detail.Format
         ' Rows whose counter is even get Gainsboro, so rows 1, 3, 5 of the printout are shaded and
         ' rows 2, 4, 6 are not.
-        If i Mod 2 = 0 Then
+        If mintDetailCnt Mod 2 = 0 Then
             Me.Detail.BackColor = Color.Gainsboro
         Else
             ' Nothing for the Color structure is Color.Empty, which clears the shading the
             ' previous row may have left on the shared section.
             Me.Detail.BackColor = Nothing
         End If
-        i += 1
+        mintDetailCnt += 1
     End Sub
 
     ''' <summary>
@@ -315,8 +313,6 @@ Public Class RptMT2187_Out
             Me.Detail.Visible = False
         End If
 
-        ' This local i shadows the class field i, so these loops leave the shading counter
-        ' untouched.
         Dim i As Integer = 0
         Dim intC As Integer = 0
 

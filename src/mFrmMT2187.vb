@@ -1427,8 +1427,6 @@ Public Class mFrmMT2187
         End Select
     End Sub
     Public Sub gFrmプリント範囲_Chk1Chg(ByVal e As Integer)
-        Dim iColor As System.Drawing.Color
-        iColor = Color.Blue
         With gFrmプリント範囲
             Select Case e
                 Case Else
